@@ -1,0 +1,12 @@
+Option Explicit On
+Imports WindowsApplication1.App_Code
+Imports System.Data.SqlServerCe
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+#Region "Windows Form Designer generated code "
+
+#End Region
+
+End Class

@@ -1,0 +1,30 @@
+Public Class MyApplication
+
+    ' The application version
+    Private Const msVersion As String = "v1.5"
+
+    ' Debug Flag
+    Private Const mfDebug As Boolean = False
+
+    Public Function Version() As String
+        Version = msVersion
+    End Function
+
+    Public Function DateCreated() As Date
+        DateCreated = DateSerial(2007, 3, 5) 'YYYY, MM, DD
+    End Function
+
+    ''' <summary>
+    ''' Returns a compile-time constant, so debug mode changes only by rebuilding.
+    ''' </summary>
+    Public Function DebugMode() As Boolean
+        DebugMode = mfDebug
+    End Function
+
+    Public Function AppPath() As String
+        ' CodeBase is a URI string, so the result is derived from a URI rather than a plain
+        ' file-system path.
+        AppPath = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.ToString)
+    End Function
+
+End Class
