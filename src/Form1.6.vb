@@ -137,8 +137,8 @@ Partial Public Class Form1
         Dim dbdate2 As String
         ' Only the date parts are used, and month and day are not zero-padded, so 5 March becomes
         ' year-3-5.
-        dbdate = Year(dtpFrom.Value) & "-" & Month(dtpFrom.Value) & "-" & Day(dtpFrom.Value)
-        dbdate2 = Year(dtpTo.Value) & "-" & Month(dtpTo.Value) & "-" & Day(dtpTo.Value)
+        dbdate = Year(dtpFrom.Value) & "-" & Month(dtpFrom.Value) & "-" & DateAndTime.Day(dtpFrom.Value)
+        dbdate2 = Year(dtpTo.Value) & "-" & Month(dtpTo.Value) & "-" & DateAndTime.Day(dtpTo.Value)
         Dim dr As SqlCeDataReader
         ' Groups by expense type when that option is checked, otherwise by payment type. Rows come
         ' in ascending order of total.

@@ -22,9 +22,8 @@ Public Class MyApplication
     End Function
 
     Public Function AppPath() As String
-        ' CodeBase is a URI string, so the result is derived from a URI rather than a plain
-        ' file-system path.
-        AppPath = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.ToString)
+        ' The folder of the program's file.
+        AppPath = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location)
     End Function
 
 End Class
