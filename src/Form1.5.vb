@@ -433,7 +433,7 @@ Partial Public Class Form1
         sValue = db.GetNewId("EXPENSES")
 
         If sValue = "" Then
-            MsgBox(moLang.Read("DBError2"), MsgBoxStyle.Information, moLang.Read("dberror1h"))
+            MsgBox(moLang.Read("ErrorDB2"), MsgBoxStyle.Information, moLang.Read("ErrorDB1h"))
             Cursor.Current = Cursors.Default
             Exit Sub
         End If
@@ -533,7 +533,7 @@ Partial Public Class Form1
         End If
 
         If txtNotes.Text.Length > 255 Then
-            txtNotes.Text = txtNotes.Text.Substring(0, 254)
+            txtNotes.Text = txtNotes.Text.Substring(0, 255)
         End If
 
         CheckFields = True

@@ -84,13 +84,13 @@ Partial Public Class Form1
     Private Sub tab_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tab.SelectedIndexChanged
         ' Every tab change hides an open report.
         pnlReport.Visible = False
-        ' Tab indexes are 0 new expense, 1 reports, 2 manage, 3 data, 4 categories, 5 options, 6
+        ' Tab indexes are 0 new expense, 1 reports, 2 data, 3 manage, 4 categories, 5 options, 6
         ' about. The menu handlers rely on these same numbers.
         Select Case tab.SelectedIndex
             Case 0
                 'new expense
                 FormMode = mMode
-            Case 3
+            Case 2
                 'data
                 lblHelp1.Text = moLang.Read("DataHelp")
                 lblHelp2.Text = ""
@@ -106,7 +106,7 @@ Partial Public Class Form1
                 'categories
                 lblHelp1.Text = moLang.Read("CategoriesHelp")
                 lblHelp2.Text = ""
-            Case 2
+            Case 3
                 'manage expense type
                 lblHelp1.Text = moLang.Read("ManageHelp")
                 lblHelp2.Text = ""
@@ -249,11 +249,12 @@ Partial Public Class Form1
 
             Dim filename As String
             filename = Trim(SaveFileDialog1.FileName)
-            ' A name without an extension gets ".xml" added, so "report" becomes "report.xml".
-            If Not filename.EndsWith(".") Then
+            ' A name without the extension gets ".xml" added, so "report" becomes "report.xml",
+            ' and "report.xml" stays as it is.
+            If Not UCase(filename).EndsWith(".XML") And Not filename.EndsWith(".") Then
                 filename = filename & "."
             End If
-            If Not UCase(filename).EndsWith("xml") Then filename = filename & "xml"
+            If Not UCase(filename).EndsWith("XML") Then filename = filename & "xml"
             If ExportXML(filename) Then
                 ' success
                 lblHelp1.Text = moLang.Read("ExportComplete")
@@ -293,11 +294,11 @@ Partial Public Class Form1
             Dim filename As String
             Try
                 filename = Trim(SaveFileDialog1.FileName)
-                ' "summary" becomes "summary.html".
-                If Not filename.EndsWith(".") Then
+                ' "summary" becomes "summary.html", and "summary.html" stays as it is.
+                If Not UCase(filename).EndsWith(".HTML") And Not filename.EndsWith(".") Then
                     filename = filename & "."
                 End If
-                If Not UCase(filename).EndsWith("html") Then filename = filename & "html"
+                If Not UCase(filename).EndsWith("HTML") Then filename = filename & "html"
                 sw = IO.File.CreateText(filename)
                 sw.Write("<html><title><b>" & moLang.Read("ExpenseReport") & " (" & FormatDateTime(Now, DateFormat.ShortDate) & ")</b></title>")
                 sw.Write("<body>")

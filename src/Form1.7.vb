@@ -92,9 +92,9 @@ Partial Public Class Form1
         moLang.AddString("ExpTypeDel", "Expense category deleted", MultiLang.Languages.English)
 
         moLang.AddString("PayTypeAdd", "A new payment type has been added", MultiLang.Languages.English)
-        moLang.AddString("ExpCat", "Payment category", MultiLang.Languages.English)
+        moLang.AddString("Paycat", "Payment category", MultiLang.Languages.English)
         moLang.AddString("PayTypeName", "Please enter the payment category name", MultiLang.Languages.English)
-        moLang.AddString("ExpTypeDel", "Payment category deleted", MultiLang.Languages.English)
+        moLang.AddString("PayTypeDel", "Payment category deleted", MultiLang.Languages.English)
 
         moLang.AddString("DataHelp", "Here you can review the saved data and edit or delete them record by record", MultiLang.Languages.English)
         moLang.AddString("AboutHelp", "This is the program information screen", MultiLang.Languages.English)
@@ -202,9 +202,9 @@ Partial Public Class Form1
         moLang.AddString("ExpTypeDel", "Η κατηγορία δαπάνης διαγράφηκε", MultiLang.Languages.Greek)
 
         moLang.AddString("PayTypeAdd", "Μια νέα κατηγορία πληρωμών", MultiLang.Languages.Greek)
-        moLang.AddString("ExpCat", "Κατηγορία πληρωμών", MultiLang.Languages.Greek)
+        moLang.AddString("Paycat", "Κατηγορία πληρωμών", MultiLang.Languages.Greek)
         moLang.AddString("PayTypeName", "Παρακαλώ εισάγετε το όνομα της κατηγορίας πληρωμών", MultiLang.Languages.Greek)
-        moLang.AddString("ExpTypeDel", "Η κατηγορία πληρωμών διαγράφηκε", MultiLang.Languages.Greek)
+        moLang.AddString("PayTypeDel", "Η κατηγορία πληρωμών διαγράφηκε", MultiLang.Languages.Greek)
 
         'Help messages
         moLang.AddString("DataHelp", "Στην οθόνη αυτή μπορείτε να δείτε όλα τα αποθηκευμένα δεδομένα και να τα διαγράψετε.", MultiLang.Languages.Greek)

@@ -26,10 +26,10 @@ Public Class PopupCalc
         ''' is first made or the control is resized. A change after that takes effect on the next
         ''' resize.
         ''' </summary>
-        Public Shared ArrowButtonOffset As Size
-        Public Shared ArrowButtonSize As Size
-        Public Shared ArrowPointsOffset As Size
-        Public Shared ArrowPointsSize As Size
+        Public Shared ArrowButtonOffset As Size = New Size(2, 2)
+        Public Shared ArrowButtonSize As Size = New Size(16, 16)
+        Public Shared ArrowPointsOffset As Size = New Size(4, 5)
+        Public Shared ArrowPointsSize As Size = New Size(8, 6)
         Public Shared BottomLabelsPos As Point
         Public Const BottomLabelHeight As Integer = 12
     End Class
