@@ -520,9 +520,9 @@ private sub btnPopup_Click(sender as System.object, e as system.eventargs) handl
     
     val = cdbl(txtAmount.Text)
 
-    ' The calculator is placed at the amount box's location, in the coordinates of that box's
-    ' container, moved down 4 pixels.
-    loc = txtAmount.Location
+    ' The calculator is placed at the amount box's location, in screen coordinates as
+    ' ShowCalculator takes it, moved down 4 pixels.
+    loc = txtAmount.Parent.PointToScreen(txtAmount.Location)
     loc.y += 4
 
     Calculator.Caption = moLang.Read("CalcPopup")

@@ -1,6 +1,7 @@
 Imports System.Reflection
 
 Public Class CalculatorTests
+    Inherits FormTests
 
     Private Sub Mouse(ByVal calculator As PopupCalc, ByVal handler As String, ByVal x As Integer, ByVal y As Integer)
         GetType(PopupCalc).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(calculator, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
@@ -22,6 +23,7 @@ Public Class CalculatorTests
         Dim form As Form1 = StartNew()
         form.btnPopup.PerformClick()
         Assert.True(form.Calculator.Visible)
+        Assert.True(form.ClientRectangle.Contains(form.Calculator.Bounds))
         Press(form.Calculator, "7 * 8 OK")
         Assert.False(form.Calculator.Visible)
         Assert.Equal("56", form.txtAmount.Text)

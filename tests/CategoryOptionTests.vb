@@ -1,4 +1,5 @@
 Public Class CategoryOptionTests
+    Inherits FormTests
 
     <Fact>
     Public Sub ExpenseCategoriesAreAddedRenamedAndDeleted()

@@ -1,6 +1,7 @@
 Imports System.Data.SqlServerCe
 
 Public Class ExpenseTests
+    Inherits FormTests
 
     <Fact>
     Public Sub EnterSavesTheExpenseAndListsIt()

@@ -1,6 +1,7 @@
 Imports System.Xml
 
 Public Class ExportTests
+    Inherits FormTests
 
     Private Function WithTwoExpenses() As Form1
         Dim form As Form1 = StartNew()

@@ -90,3 +90,17 @@ Friend Module Harness
     End Function
 
 End Module
+
+''' <summary>
+''' Closes the forms a test leaves open, so that a failed test can't keep the test host running.
+''' </summary>
+Public MustInherit Class FormTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            form.Dispose()
+        Next
+    End Sub
+
+End Class

@@ -1,4 +1,5 @@
 Public Class StartTests
+    Inherits FormTests
 
     <Fact>
     Public Sub FirstStartCreatesDatabaseWithSeededCategoriesAndWelcomes()
