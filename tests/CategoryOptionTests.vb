@@ -1,40 +1,36 @@
 Public Class CategoryOptionTests
     Inherits FormTests
 
+    ''' <summary>
+    ''' Adds, renames and deletes a category of the kind named with the Categories tab's buttons.
+    ''' </summary>
+    Private Sub AddRenameDelete(ByVal form As Form1, ByVal kind As String, ByVal list As ListBox, ByVal combo As ComboBox, ByVal add As Button, ByVal rename As Button, ByVal delete As Button)
+        form.tab.SelectedIndex = 4
+        Dim seeded As Integer = combo.Items.Count
+        Answer(add, "Bank|OK")
+        Assert.Equal("A new " & kind.ToLower() & " type has been added", form.lblHelp1.Text)
+        Assert.Contains("Bank", combo.Items.Cast(Of String))
+        list.SelectedItem = "Bank"
+        Answer(rename, "Transfer|OK")
+        Assert.Equal(kind & " category 'Bank' has been updated to 'Transfer'", form.lblHelp1.Text)
+        Assert.Contains("Transfer", combo.Items.Cast(Of String))
+        list.SelectedItem = "Transfer"
+        Assert.Equal({"Please Confirm"}, Answer(delete, "Yes"))
+        Assert.Equal(kind & " category deleted", form.lblHelp1.Text)
+        Assert.Equal(seeded, combo.Items.Count)
+        form.Close()
+    End Sub
+
     <Fact>
     Public Sub ExpenseCategoriesAreAddedRenamedAndDeleted()
         Dim form As Form1 = StartNew()
-        form.tab.SelectedIndex = 4
-        Answer(form.btnAddExp, "Travel|OK")
-        Assert.Equal("A new expense type has been added", form.lblHelp1.Text)
-        Assert.Contains("Travel", form.cmbExpense.Items.Cast(Of String))
-        form.lstExpenses.SelectedItem = "Travel"
-        Answer(form.btnModExp, "Trips|OK")
-        Assert.Equal("Expense category 'Travel' has been updated to 'Trips'", form.lblHelp1.Text)
-        Assert.Contains("Trips", form.cmbExpense.Items.Cast(Of String))
-        form.lstExpenses.SelectedItem = "Trips"
-        Assert.Equal({"Please Confirm"}, Answer(form.btnDelExp, "Yes"))
-        Assert.Equal("Expense category deleted", form.lblHelp1.Text)
-        Assert.Equal(7, form.cmbExpense.Items.Count)
-        form.Close()
+        AddRenameDelete(form, "Expense", form.lstExpenses, form.cmbExpense, form.btnAddExp, form.btnModExp, form.btnDelExp)
     End Sub
 
     <Fact>
     Public Sub PaymentCategoriesAreAddedRenamedAndDeleted()
         Dim form As Form1 = StartNew()
-        form.tab.SelectedIndex = 4
-        Answer(form.btnAddPay, "Bank|OK")
-        Assert.Equal("A new payment type has been added", form.lblHelp1.Text)
-        Assert.Contains("Bank", form.cmbPayment.Items.Cast(Of String))
-        form.lstPayments.SelectedItem = "Bank"
-        Answer(form.btnModPay, "Transfer|OK")
-        Assert.Equal("Payment category 'Bank' has been updated to 'Transfer'", form.lblHelp1.Text)
-        Assert.Contains("Transfer", form.cmbPayment.Items.Cast(Of String))
-        form.lstPayments.SelectedItem = "Transfer"
-        Assert.Equal({"Please Confirm"}, Answer(form.btnDelPay, "Yes"))
-        Assert.Equal("Payment category deleted", form.lblHelp1.Text)
-        Assert.Equal(4, form.cmbPayment.Items.Count)
-        form.Close()
+        AddRenameDelete(form, "Payment", form.lstPayments, form.cmbPayment, form.btnAddPay, form.btnModPay, form.btnDelPay)
     End Sub
 
     <Fact>
