@@ -82,7 +82,8 @@ Public Class ExpenseTests
 
         form = Start()
         Assert.Equal(1, form.lsvData.Items.Count)
-        Assert.Equal({"20.0", "Fuel", "a"}, Texts(form.lsvData.Items(0)).Skip(2).Where(Function(t, i) i <> 2 And i < 4))
+        Dim row() As String = Texts(form.lsvData.Items(0))
+        Assert.Equal({"20.0", "Fuel", "a"}, {row(2), row(3), row(5)})
         form.Close()
     End Sub
 
