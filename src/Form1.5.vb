@@ -163,6 +163,7 @@ Partial Public Class Form1
 			lstExpenses.Items.Add(sItem)
 		Loop
 		
+		myreader.Close()
 		myreader = Nothing
 		
     End Sub
@@ -182,6 +183,7 @@ Partial Public Class Form1
 			lstPayments.Items.Add(sItem)
 		Loop
 		
+		myreader.Close()
 		myreader = Nothing
 		
 	End Sub
@@ -389,6 +391,7 @@ Partial Public Class Form1
         Dim pen As New System.Drawing.Pen(Color.Black)
         ' Draws a border inset 2 pixels, sized 236 by 70.
         e.Graphics.DrawRectangle(pen, 2, 2, 236, 70)
+        pen.Dispose()
     End Sub
 
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
@@ -441,10 +444,11 @@ Partial Public Class Form1
         If FormMode = Mode.cAddMode Then
 
 
-            ' Commas in the amount become dots so SQL gets a dot decimal, e.g. "12,50" becomes
-            ' 12.50. Text values are quoted by doubling single quotes.
+            ' The amount is read in the current culture and written with a dot decimal, so "12,50"
+            ' with a decimal comma gives 12.5 and "1,000" with a comma group gives 1000. Text values
+            ' are quoted by doubling single quotes.
             sSQL = "insert into expenses (id, amount, expensetype, paymenttype, expensedate, notes1) values " & _
-                     "(" & sValue & ", " & Replace(txtAmount.Text, ",", ".") & ", '" & Replace(cmbExpense.Text, "'", "''") & "', '" & Replace(cmbPayment.Text, "'", "''") & "'," & ConvertDate(dtpDate.Value) & ",'" & Replace(txtNotes.Text, "'", "''") & "')"
+                     "(" & sValue & ", " & Str(CDbl(txtAmount.Text)) & ", '" & Replace(cmbExpense.Text, "'", "''") & "', '" & Replace(cmbPayment.Text, "'", "''") & "'," & ConvertDate(dtpDate.Value) & ",'" & Replace(txtNotes.Text, "'", "''") & "')"
             db.ExecuteNonQuery(sSQL)
 
             '-----------------------------------------------------
@@ -466,7 +470,7 @@ Partial Public Class Form1
 
         Else
 			
-			sSQL = "update expenses set amount=" & Replace(txtAmount.Text, ",", ".") & ", expensetype='" & Replace(cmbExpense.Text, "'", "''") & "', paymenttype='" & Replace(cmbPayment.Text, "'", "''") & "', expensedate=" & ConvertDate(dtpDate.Value) & ", notes1='" & Replace(txtNotes.Text, "'", "''") & "' where id=" & mlCurrentID
+			sSQL = "update expenses set amount=" & Str(CDbl(txtAmount.Text)) & ", expensetype='" & Replace(cmbExpense.Text, "'", "''") & "', paymenttype='" & Replace(cmbPayment.Text, "'", "''") & "', expensedate=" & ConvertDate(dtpDate.Value) & ", notes1='" & Replace(txtNotes.Text, "'", "''") & "' where id=" & mlCurrentID
 			db.ExecuteNonQuery(sSQL)
 			
 			'-----------------------------------------------------
@@ -560,10 +564,11 @@ Partial Public Class Form1
             cmbExpense.Text = myreader.Item("expensetype")
             cmbPayment.Text = myreader.Item("paymenttype")
             txtAmount.Text = myreader.Item("amount")
-            txtNotes.Text = myreader.Item("notes1")
+            txtNotes.Text = "" & myreader.Item("notes1")
             Me.tab.SelectedIndex = 0
 
         End If
+        myreader.Close()
 
 	End Sub
 
@@ -640,14 +645,14 @@ Partial Public Class Form1
             End If
             lblHelp1.Text = moLang.Read("Expcat") & " '" & s & "' " & moLang.Read("updated") & " '" & an & "'"
         Catch ex As Exception
-
+            MsgBox(moLang.Read("ErrorDB2"), MsgBoxStyle.Information, moLang.Read("ErrorDB1h"))
         End Try
 
     End Sub
 	
     Private Sub btnDelExp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelExp.Click
 		
-        If lstExpenses.SelectedIndex >= lstExpenses.Items.Count Then
+        If lstExpenses.SelectedIndex < 0 Or lstExpenses.SelectedIndex >= lstExpenses.Items.Count Then
             Exit Sub
         End If
 
@@ -664,7 +669,7 @@ Partial Public Class Form1
             End If
             lblHelp1.Text = moLang.Read("ExpTypeDel")
 		Catch ex As Exception
-			
+			MsgBox(moLang.Read("ErrorDB2"), MsgBoxStyle.Information, moLang.Read("ErrorDB1h"))
 		End Try
 		
 	End Sub

@@ -32,8 +32,8 @@ Partial Public Class Form1
             If Not s = "" Then
                 Try
                     ' Rows are matched by the old name, so every payment type with that name gets
-                    ' renamed. Any exception is dropped, which leaves the list and the help label
-                    ' as they were.
+                    ' renamed. An error is reported and leaves the list and the help label as they
+                    ' were.
                     db.ExecuteNonQuery("update PaymentTypes set name='" & s.Replace("'", "''") & "' where name = '" & CStr(lstPayments.Items(lstPayments.SelectedIndex)).Replace("'", "''") & "'")
                     FillPaymentTypes()
                     If cmbPayment.Items.Count > 0 Then
@@ -41,6 +41,7 @@ Partial Public Class Form1
                     End If
                     lblHelp1.Text = moLang.Read("Paycat") & " '" & s1 & "' " & moLang.Read("updated") & " '" & s & "'"
                 Catch ex As Exception
+                    MsgBox(moLang.Read("ErrorDB2"), MsgBoxStyle.Information, moLang.Read("ErrorDB1h"))
                 End Try
 
             End If
@@ -64,7 +65,7 @@ Partial Public Class Form1
                 End If
                 lblHelp1.Text = moLang.Read("PayTypeDel")
             Catch ex As Exception
-
+                MsgBox(moLang.Read("ErrorDB2"), MsgBoxStyle.Information, moLang.Read("ErrorDB1h"))
             End Try
         End If
     End Sub
@@ -266,6 +267,7 @@ Partial Public Class Form1
         Dim pen As Pen = New Pen(Color.Black)
         ' The border is inset 2 pixels on each side.
         e.Graphics.DrawRectangle(pen, 2, 2, pnlWelcome.Width - 4, pnlWelcome.Height - 4)
+        pen.Dispose()
     End Sub
 
     Private Sub btnWelcomeOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWelcomeOK.Click
@@ -282,6 +284,7 @@ Partial Public Class Form1
     Private Sub Panel2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlInputBox.Paint
         Dim pen As Pen = New Pen(Color.Black)
         e.Graphics.DrawRectangle(pen, 2, 2, pnlInputBox.Width - 4, pnlInputBox.Height - 4)
+        pen.Dispose()
     End Sub
 
     Private Sub btnExportHTML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportHTML.Click
@@ -311,12 +314,13 @@ Partial Public Class Form1
                     ' type, payment type, notes1.
                     sw.Write("<tr>" & "<td>" & FormatDateTime((dr.Item("expensedate")), DateFormat.ShortDate) & "</td>")
                     sw.Write("<td>" & Format(dr.Item("amount"), "##0.0#") & "</td>")
-                    sw.Write("<td>" & dr.Item("expensetype") & "</td>")
-                    sw.Write("<td>" & dr.Item("paymenttype") & "</td>")
-                    sw.Write("<td>" & dr.Item("notes1") & "</td></tr>")
+                    sw.Write("<td>" & Net.WebUtility.HtmlEncode("" & dr.Item("expensetype")) & "</td>")
+                    sw.Write("<td>" & Net.WebUtility.HtmlEncode("" & dr.Item("paymenttype")) & "</td>")
+                    sw.Write("<td>" & Net.WebUtility.HtmlEncode("" & dr.Item("notes1")) & "</td></tr>")
                     ' This total adds the raw amounts, not the rounded ones shown in the cells.
                     sum += dr.Item("amount")
                 End While
+                dr.Close()
                 sw.Write("</table>")
                 sw.Write("<br>&nbsp;<p><u>" & moLang.Read("Sum") & ": " & Format(sum, "##0.0#") & "</u>")
                 sw.Write("</body></html>")

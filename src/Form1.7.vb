@@ -511,10 +511,9 @@ private sub btnPopup_Click(sender as System.object, e as system.eventargs) handl
     dim val as double
     dim loc as new System.Drawing.Point
     
-    ' A blank box is written back as "0" before parsing, so the calculator opens at 0 and the box
-    ' shows it. Any other text must parse as a number in the current culture, or CDbl throws
-    ' InvalidCastException.
-    if trim(txtAmount.text) = ""  then
+    ' A blank or non-numeric box is written back as "0" before parsing, so the calculator opens at
+    ' 0 and the box shows it.
+    if not isnumeric(txtAmount.text) then
      txtAmount.text = "0"   
     end if
     
@@ -532,11 +531,11 @@ end sub
 private sub btnPlus_Click(sender as system.object, e as system.eventargs) handles btnPlus.Click
 
     dim v as double
-    if trim(txtAmount.Text) = "" then
+    if not isnumeric(txtAmount.Text) then
       txtAmount.Text = "0"   
     end if
 
-    ' Same blank-to-"0" rule and CDbl precondition as the calculator button.
+    ' Same rule as the calculator button: a blank or non-numeric box becomes "0".
     v = CDbl(txtAmount.Text)
     v += 0.5
     ' "##0.0#" keeps at least one integer digit and one or two decimals. For example, 2 becomes
@@ -549,7 +548,7 @@ end sub
 private sub btnMinus_Click(sender as system.object, e as system.eventargs) handles btnMinus.Click
 
     dim v as double
-    if trim(txtAmount.Text) ="" then
+    if not isnumeric(txtAmount.Text) then
         txtAmount.Text = "0"
     end if
     

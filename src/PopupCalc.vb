@@ -332,10 +332,10 @@ Public Class PopupCalc
                                 Me.Invalidate()
                             End If
                         End If
-                    ' C removes the last character rather than clearing. At one character it
-                    ' resets to "0".
+                    ' C removes the last character rather than clearing. At one digit, with or
+                    ' without a minus sign, it resets to "0".
                     Case "C"
-                        If m_numbers.Length > 1 Then
+                        If m_numbers.TrimStart("-"c).Length > 1 Then
                             m_numbers = m_numbers.Substring(0, m_numbers.Length - 1)
                             Me.Invalidate()
                         Else

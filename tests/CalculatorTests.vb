@@ -40,7 +40,7 @@ Public Class CalculatorTests
     <Fact>
     Public Sub KeysComputeLeftToRight()
         Dim form As Form1 = StartNew()
-        For Each sequence As String In {"2 + 3 * 4 =|20", "8 / 0 =|8", "1 2 3 C =|12"}
+        For Each sequence As String In {"2 + 3 * 4 =|20", "8 / 0 =|8", "1 2 3 C =|12", "2 - 7 = C + 1 =|1"}
             form.txtAmount.Text = "0"
             form.btnPopup.PerformClick()
             Press(form.Calculator, sequence.Split("|"c)(0) & " OK")

@@ -9,11 +9,20 @@ Public Class ExpenseTests
         Record(form, Today, "12.5", "Fuel", "VISA", "lunch")
         Assert.Equal("Record saved. Waiting for input...", form.lblHelp1.Text)
         Assert.Equal(1, form.lsvData.Items.Count)
+        Record(form, Today, "1,000", "Rent", "Cash")
         form.Close()
 
         form = Start()
         Assert.Equal({"1", FormatDateTime(Today, DateFormat.ShortDate), "12.5", "Fuel", "VISA", "lunch", "1"}, Texts(form.lsvData.Items(0)))
+        Assert.Equal("1000.0", form.lsvData.Items(1).SubItems(2).Text)
         form.Close()
+    End Sub
+
+    Private Sub Execute(ByVal sql As String)
+        Dim connection As New SqlCeConnection("Data Source=" & AppFile("LogiNET.sdf"))
+        connection.Open()
+        Call New SqlCeCommand(sql, connection).ExecuteNonQuery()
+        connection.Close()
     End Sub
 
     <Fact>
@@ -30,10 +39,7 @@ Public Class ExpenseTests
         Answer(form.btnOKNew, "Yes")
         Assert.Equal(255, form.lsvData.Items(0).SubItems(5).Text.Length)
 
-        Dim connection As New SqlCeConnection("Data Source=" & AppFile("LogiNET.sdf"))
-        connection.Open()
-        Call New SqlCeCommand("delete from idtable", connection).ExecuteNonQuery()
-        connection.Close()
+        Execute("delete from idtable")
         form.txtAmount.Text = "3"
         Assert.Equal({"DB Error!"}, Answer(form.btnOKNew, "OK"))
         Assert.Equal(1, form.lsvData.Items.Count)
@@ -49,6 +55,9 @@ Public Class ExpenseTests
         form.txtAmount.Text = "0.3"
         form.btnMinus.PerformClick()
         Assert.Equal("0.0", form.txtAmount.Text)
+        form.txtAmount.Text = "abc"
+        form.btnPlus.PerformClick()
+        Assert.Equal("0.5", form.txtAmount.Text)
 
         form.txtAmount.Text = "9"
         form.cmbExpense.Text = "Rent"
@@ -69,9 +78,16 @@ Public Class ExpenseTests
         Assert.Equal(0, form.tab.SelectedIndex)
         Assert.Equal("edit mode", form.lblHelp2.Text)
         Assert.Equal({"12.5", "Fuel", "VISA", "a"}, {form.txtAmount.Text, form.cmbExpense.Text, form.cmbPayment.Text, form.txtNotes.Text})
-        form.txtAmount.Text = "20"
+        form.txtAmount.Text = "1,020"
         form.btnOKNew.PerformClick()
-        Assert.Equal("20.0", form.lsvData.Items(0).SubItems(2).Text)
+        Assert.Equal("1020.0", form.lsvData.Items(0).SubItems(2).Text)
+
+        Execute("update expenses set notes1 = null where id = 2")
+        form.tab.SelectedIndex = 2
+        form.lsvData.Items(1).Selected = True
+        form.lsvData.Items(0).Selected = False
+        form.btnDataEdit.PerformClick()
+        Assert.Equal({"4", ""}, {form.txtAmount.Text, form.txtNotes.Text})
 
         form.tab.SelectedIndex = 2
         form.lsvData.Items(1).Selected = True
@@ -83,7 +99,7 @@ Public Class ExpenseTests
         form = Start()
         Assert.Equal(1, form.lsvData.Items.Count)
         Dim row() As String = Texts(form.lsvData.Items(0))
-        Assert.Equal({"20.0", "Fuel", "a"}, {row(2), row(3), row(5)})
+        Assert.Equal({"1020.0", "Fuel", "a"}, {row(2), row(3), row(5)})
         form.Close()
     End Sub
 
