@@ -106,7 +106,7 @@ Partial Public Class Form1
         Me.ColumnHeader9 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader7 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader8 = New System.Windows.Forms.ColumnHeader
-        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.pnlHelp = New System.Windows.Forms.Panel
         Me.lblHelp2 = New System.Windows.Forms.Label
         Me.lblHelp1 = New System.Windows.Forms.Label
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
@@ -746,12 +746,12 @@ Partial Public Class Form1
         Me.ColumnHeader8.Text = "Amount"
         Me.ColumnHeader8.Width = 80
         '
-        'Panel1
+        'pnlHelp
         '
-        Me.Panel1.Controls.Add(Me.lblHelp2)
-        Me.Panel1.Controls.Add(Me.lblHelp1)
-        Me.Panel1.Location = New System.Drawing.Point(0, 192)
-        Me.Panel1.Size = New System.Drawing.Size(248, 80)
+        Me.pnlHelp.Controls.Add(Me.lblHelp2)
+        Me.pnlHelp.Controls.Add(Me.lblHelp1)
+        Me.pnlHelp.Location = New System.Drawing.Point(0, 192)
+        Me.pnlHelp.Size = New System.Drawing.Size(248, 80)
         '
         'lblHelp2
         '
@@ -854,7 +854,7 @@ Partial Public Class Form1
         Me.ClientSize = New System.Drawing.Size(714, 552)
         Me.Controls.Add(Me.pnlInputBox)
         Me.Controls.Add(Me.pnlWelcome)
-        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.pnlHelp)
         Me.Controls.Add(Me.tab)
         Me.Controls.Add(Me.pnlReport)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)

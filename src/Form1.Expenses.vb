@@ -264,13 +264,13 @@ Partial Public Class Form1
     ''' Setting SelectedIndex = 0 throws when source is empty, so source must hold at least one
     ''' item.
     ''' </summary>
-    Public Sub FillList(ByVal cmb As System.Windows.Forms.ListBox, ByVal source As System.Collections.ArrayList)
+    Public Sub FillList(ByVal lst As System.Windows.Forms.ListBox, ByVal source As System.Collections.ArrayList)
         Dim i As Integer
-        cmb.Items.Clear()
+        lst.Items.Clear()
         For i = 0 To source.Count - 1
-            cmb.Items.Add(source(i).ToString)
+            lst.Items.Add(source(i).ToString)
         Next i
-        cmb.SelectedIndex = 0
+        lst.SelectedIndex = 0
     End Sub
 
     Public Sub FillCombo(ByVal cmb As System.Windows.Forms.ComboBox, ByVal source As System.Collections.ArrayList)
@@ -284,17 +284,17 @@ Partial Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		
-		Dim booA As Boolean
+		Dim booFirstRun As Boolean
 		
         Cursor.Current = Cursors.WaitCursor
         Application.DoEvents()
 
-        booA = False
+        booFirstRun = False
 		
 		' Checked before InitDB, which creates the file. This is what decides whether the welcome
 		' panel appears.
 		If Not File.Exists(MyApp.AppPath & "\LogiNET.sdf") Then
-            booA = True
+            booFirstRun = True
 		End If
         InitMultiLang()
 		
@@ -334,7 +334,7 @@ Partial Public Class Form1
 
             FormMode = Mode.cAddMode
 
-            If booA Then
+            If booFirstRun Then
                 Welcome()
             End If
 
@@ -387,7 +387,7 @@ Partial Public Class Form1
 		
     End Sub
 
-    Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
+    Private Sub pnlHelp_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlHelp.Paint
         Dim pen As New System.Drawing.Pen(Color.Black)
         ' Draws a border inset 2 pixels, sized 236 by 70.
         e.Graphics.DrawRectangle(pen, 2, 2, 236, 70)

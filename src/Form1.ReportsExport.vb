@@ -201,7 +201,7 @@ Partial Public Class Form1
         End If
         ' The connection is closed first because the .sdf file cannot be deleted while it is open.
         db.SQLConnection.Close()
-        System.IO.File.Delete(myApp.AppPath & "\LogiNET.sdf")
+        System.IO.File.Delete(MyApp.AppPath & "\LogiNET.sdf")
         MsgBox(moLang.Read("Restart"), MsgBoxStyle.Information, moLang.Read("DBdeleted"))
         ' The app exits after deletion because db still refers to the deleted file, so a restart
         ' is needed.
@@ -212,12 +212,12 @@ Partial Public Class Form1
         ' Auto-export only runs when the setting is exactly the string "True".
         If moSettings.GetValue("AutoExport") = "True" Then
             'auto export the xml file
-            ExportXML(myApp.AppPath & "\expdata.xml")
+            ExportXML(MyApp.AppPath & "\expdata.xml")
         End If
 
         ' Export and settings writing happen before db is released, because ExportXML uses
         ' db.SQLConnection.
-        moSettings.WriteSettings(myApp.AppPath & "\config.ini")
+        moSettings.WriteSettings(MyApp.AppPath & "\config.ini")
 
         db = Nothing
         moLang = Nothing
@@ -281,7 +281,7 @@ Partial Public Class Form1
         pnlWelcome.Visible = False
     End Sub
 
-    Private Sub Panel2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlInputBox.Paint
+    Private Sub pnlInputBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlInputBox.Paint
         Dim pen As Pen = New Pen(Color.Black)
         e.Graphics.DrawRectangle(pen, 2, 2, pnlInputBox.Width - 4, pnlInputBox.Height - 4)
         pen.Dispose()

@@ -78,7 +78,7 @@ Partial Public Class Form1
    Friend WithEvents lblInputTitle As System.Windows.Forms.Label
    Friend WithEvents txtInputBox As System.Windows.Forms.TextBox
    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-   Friend WithEvents Panel1 As System.Windows.Forms.Panel
+   Friend WithEvents pnlHelp As System.Windows.Forms.Panel
    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
    Friend WithEvents optLangEnglish As System.Windows.Forms.RadioButton

@@ -4,13 +4,13 @@ Module modGlobals
 
     Private Function Xor11(ByVal txt As String) As String
         Dim ch As String = ""
-        Dim l As String = ""
+        Dim result As String = ""
         For i As Integer = 0 To txt.Length - 1
             ch = CStr(txt.Substring(i, 1))
             ch = Chr(Asc(ch) Xor 11)
-            l &= ch
+            result &= ch
         Next
-        Return l
+        Return result
     End Function
 
     Public Function Encode(ByVal code As String) As String
