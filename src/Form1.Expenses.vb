@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Globalization
 Imports Microsoft.Win32
 Imports System.IO
 Imports System.Data.SqlClient
@@ -67,23 +66,23 @@ Partial Public Class Form1
                 lItem.SubItems.Add(strD)
                 lItem.SubItems.Add(strA)
                 If Not myreader.IsDBNull(2) Then
-                    lItem.SubItems.Add("" & myreader.GetString(2))
+                    lItem.SubItems.Add(myreader.GetString(2))
                 Else
                     lItem.SubItems.Add("")
                 End If
                 If Not myreader.IsDBNull(3) Then
-                    lItem.SubItems.Add("" & myreader.GetString(3))
+                    lItem.SubItems.Add(myreader.GetString(3))
                 Else
                     lItem.SubItems.Add("")
                 End If
                 If Not myreader.IsDBNull(4) Then
-                    lItem.SubItems.Add("" & myreader.GetString(4))
+                    lItem.SubItems.Add(myreader.GetString(4))
                 Else
                     lItem.SubItems.Add("")
                 End If
                 ' Column 6 holds the database id. Edit and delete read it back from SubItems(6),
                 ' so the column order must stay: number, date, amount, type, payment, notes, id.
-                lItem.SubItems.Add("" & myreader.GetValue(5).ToString)
+                lItem.SubItems.Add(myreader.GetValue(5).ToString)
                 lsvData.Items.Add(lItem)
             Loop
 
@@ -101,8 +100,6 @@ Partial Public Class Form1
     ''' returns False, and Form1_Load then exits the application.
     ''' </summary>
     Private Function InitDB() As Boolean
-		
-        Dim booFound As Boolean
 		
         Try
 
@@ -256,7 +253,7 @@ Partial Public Class Form1
         ClearFields()
 
         lblVersion.Text = MyApp.Version()
-        lblVersionDate.Text = FormatDateTime(CDate(MyApp.DateCreated()), DateFormat.ShortDate)
+        lblVersionDate.Text = FormatDateTime(MyApp.DateCreated(), DateFormat.ShortDate)
 		
 	End Sub
 
@@ -400,9 +397,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ClearFields()
-        Dim f As NumberFormatInfo = CultureInfo.CurrentCulture.NumberFormat
-        Dim sep As String = f.NumberDecimalSeparator
-
         Try
             ' The Try absorbs the error raised when a combo has no items.
             cmbExpense.SelectedIndex = 0
@@ -474,8 +468,6 @@ Partial Public Class Form1
 			db.ExecuteNonQuery(sSQL)
 			
 			'-----------------------------------------------------
-            ln = New ListViewItem
-
             ' Updates the currently selected row, which must still be the row loaded by Edit. With
             ' no selection, SelectedIndices(0) throws.
             ln = lsvData.Items.Item(lsvData.SelectedIndices(0))

@@ -509,7 +509,7 @@ Partial Public Class Form1
 private sub btnPopup_Click(sender as System.object, e as system.eventargs) handles ctxcalculator.click, btnPopup.Click
 
     dim val as double
-    dim loc as new System.Drawing.Point
+    dim loc as System.Drawing.Point
     
     ' A blank or non-numeric box is written back as "0" before parsing, so the calculator opens at
     ' 0 and the box shows it.

@@ -64,7 +64,6 @@ Public Class MultiLang
 
     Public Function Read(ByVal name As String) As String
         Dim iIndex As Integer, oEntry As Entry
-        Dim sTmp As String = ""
 
         name = UCase(name)
         For iIndex = 0 To maStrings.Count - 1

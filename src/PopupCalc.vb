@@ -92,8 +92,7 @@ Public Class PopupCalc
         If Me.Parent Is Nothing Then
             Me.TopLevelControl.Controls.Add(Me)
         End If
-        Dim pos As Point = Nothing
-        pos = position
+        Dim pos As Point = position
         Dim p As Point = Me.Parent.Location
         ' position is in screen coordinates. Subtracting the top-level control's client origin on
         ' screen turns it into client coordinates: with the origin at screen (100, 50), position
@@ -258,11 +257,7 @@ Public Class PopupCalc
     Private Sub DrawKeys(ByVal g As Graphics)
         ' Every label is centred using the size of "0", whatever its own width.
         Dim sz As Size = g.MeasureString("0", m_fontKeys).ToSize
-        Dim sData As String = "7894561230" & m_decimalSeparator & "C/*-+="
-        Dim dx As Integer = CInt(Me.Width / 6)
-        Dim dy As Integer = dx
-        Dim dShift As Integer = CInt(dx / 3)
-        Dim nYPos As Integer = ConstValues.CaptionHeight + 38
+        Dim dx, dy As Integer
         Dim key As Integer
         Dim i, j As Integer
         Dim text As String

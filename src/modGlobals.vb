@@ -6,7 +6,7 @@ Module modGlobals
         Dim ch As String = ""
         Dim result As String = ""
         For i As Integer = 0 To txt.Length - 1
-            ch = CStr(txt.Substring(i, 1))
+            ch = txt.Substring(i, 1)
             ch = Chr(Asc(ch) Xor 11)
             result &= ch
         Next
@@ -20,7 +20,7 @@ Module modGlobals
             crypted &= Chr(32 + CInt(Rnd() * 128))
         Next
         For a As Integer = 0 To code.Length - 1
-            c = CStr(code.Substring(a, 1))
+            c = code.Substring(a, 1)
             c = Chr(Asc(c) Xor 11)
             Mid(crypted, a * 4 + 1, 1) = c
         Next
